@@ -42,3 +42,13 @@ Partial Friend NotInheritable Class MySettings
         End Get
     End Property
 End Class
+
+Namespace My
+    Friend Module MySettingsProperty
+        Friend ReadOnly Property Settings() As Global.InfraUltra_Sound_Generator.MySettings
+            Get
+                Return Global.InfraUltra_Sound_Generator.MySettings.Default
+            End Get
+        End Property
+    End Module
+End Namespace
