@@ -33,6 +33,7 @@ Public Class Beep
                 ' Rewind so the player reads from the RIFF header.
                 MS.Seek(0, IO.SeekOrigin.Begin)
                 Using SP As New Media.SoundPlayer(MS)
+                    SP.Load()
                     SP.Play()
                 End Using
             End Using
