@@ -34,7 +34,7 @@ Public Class Beep
                 MS.Seek(0, IO.SeekOrigin.Begin)
                 Using SP As New Media.SoundPlayer(MS)
                     SP.Load()
-                    SP.Play()
+                    SP.PlaySync()
                 End Using
             End Using
         End Using

@@ -11,7 +11,6 @@ Public Class Tests
         F.Frequency.Value = 1000
         F.Duration.Value = 1000
         F.Play.PerformClick()
-        Threading.Thread.Sleep(2000)
         F.Close()
         GC.Collect()
         GC.WaitForPendingFinalizers()
