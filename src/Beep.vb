@@ -1,5 +1,5 @@
 Public Class Beep
-    Shared Sub c(Amplitude As Integer, Frequency As Integer, Duration As Integer)
+    Shared Sub Play(Amplitude As Integer, Frequency As Integer, Duration As Integer)
         ' Amplitude is per mille of full scale: 1000 gives 32767, the largest Short, and larger
         ' values make CShort overflow.
         Dim A As Double = Amplitude * 2 ^ 15 / 1000 - 1

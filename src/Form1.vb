@@ -20,6 +20,6 @@ Public Class Form1
     End Sub
 
     Private Sub Play_Click(sender As Object, e As EventArgs) Handles Play.Click
-        Beep.c(Amplitude.Value, Frequency.Value, Duration.Value)
+        Beep.Play(Amplitude.Value, Frequency.Value, Duration.Value)
     End Sub
 End Class

@@ -32,6 +32,6 @@ Public Class Tests
 
     <Fact>
     Sub AmplitudeOver1000Overflows()
-        Assert.Throws(Of OverflowException)(Sub() Beep.c(1001, 1000, 100))
+        Assert.Throws(Of OverflowException)(Sub() Beep.Play(1001, 1000, 100))
     End Sub
 End Class
