@@ -33,7 +33,6 @@ Public Class Beep
                 ' Rewind so the player reads from the RIFF header.
                 MS.Seek(0, IO.SeekOrigin.Begin)
                 Using SP As New Media.SoundPlayer(MS)
-                    SP.Load()
                     SP.PlaySync()
                 End Using
             End Using
